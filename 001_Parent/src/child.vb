@@ -1,0 +1,421 @@
+Imports System.Threading
+Imports System.IO
+
+''' <summary>
+''' Main form and tray icon. It holds the watcher thread and transfer objects, shows status messages
+''' and writes them to a daily log file.
+''' </summary>
+Public Class child
+    ''' <summary>
+    ''' Listmess uses this only as a SyncLock target. SyncLock takes the object's monitor, not the
+    ''' Mutex wait handle.
+    ''' </summary>
+    Public [lock] As Mutex
+    Public fw As FWFTPC.ftpfw
+    Public parmc As FWFTPC.FtpParms
+    Public t As Thread
+    Public running As Boolean
+    Public LastState As ThreadState
+    Public w As StreamWriter
+    Public currentlogname As String
+    Public lastday As String
+    Public dirwatchState As String
+    Public alternate As Boolean
+    Private Delegate Sub ListmessDelegate(ByVal msg As String)
+    Private Delegate Sub progressDelegate(ByVal val As Int32)
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        startwatch()
+
+    End Sub
+    Private Sub lb1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+    ''' <summary>
+    ''' Safe to call from the worker thread. Invoke blocks until the UI thread has set the value. A
+    ''' value outside the bar's range (0 to 100 by default) throws, and the exception is swallowed
+    ''' here.
+    ''' </summary>
+    Public Sub Updateprogress(ByVal val As Int32)
+        Try
+            Dim d As New progressDelegate(AddressOf progUpdate)
+            Me.Invoke(d, val)
+        Catch err As Exception
+
+        End Try
+    End Sub
+
+    Public Sub progUpdate(ByVal val As Int32)
+        pb1.Value = val
+    End Sub
+
+
+    ''' <summary>
+    ''' A user close only hides the form to the tray. Application.Exit and system shutdown arrive
+    ''' with other reasons, so the form really closes.
+    ''' </summary>
+    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.ShowInTaskbar = False
+            Me.Hide()
+            NotifyIcon1.Visible = True
+        End If
+    End Sub
+    ''' <summary>
+    ''' Expects item text with at least two "=" signs. For "SN=1234 ISSUER=CA1", clientsn is "1234"
+    ''' and clientissuedby is "CA1". Fewer signs throw. With no selection, both ByRef arguments are
+    ''' left unchanged.
+    ''' </summary>
+    Private Sub GetClientcert(ByRef clientsn As String, ByRef clientissuedby As String)
+        Dim sel As String
+        sel = ClientCert.SelectedItem
+        If sel Is Nothing Then
+        Else
+            Dim sp() As String
+            sp = sel.Split("=")
+            Dim sp2() As String
+            Dim sp3 As String = sp(1)
+            sp2 = sp3.Split(" ")
+            clientsn = sp2(0)
+            clientissuedby = sp(2)
+        End If
+    End Sub
+
+    Private Sub Form1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        [lock] = New Mutex(False)
+        dirwatchState = "dirFTPS stopped"
+        components = New System.ComponentModel.Container
+
+        ' One minute. Timer2 drives the daily log rollover.
+        Timer2.Interval = 60000
+        Timer2.Enabled = True
+        LoadDefaults()
+
+        If AutoStart.Checked Then
+            startwatch()
+            ' startwatch must leave fw and t assigned, because both are used straight after it.
+            fw.shutdown = False
+            errmsg("Auto Started Directory FTP")
+            ' Blocks the UI thread for a second so the new thread has time to start before its
+            ' state is read.
+            Thread.Sleep(1000)
+            ' Compared by equality, so only these exact ThreadState values count as running.
+            If t.ThreadState = ThreadState.Running Or t.ThreadState = ThreadState.WaitSleepJoin Then
+                NotifyMenu.Items(0).Text = "Stop Directory Watching"
+                NotifyIcon1.Icon = New System.Drawing.Icon("check.ico")
+                If UseSubs.Checked Then
+                    dirwatchState = "Watching Directories: " & localDir.Text
+                Else
+                    dirwatchState = "Watching Directory: " & localDir.Text
+                End If
+            End If
+        End If
+
+
+    End Sub
+    Public Sub LoadDefaults()
+
+        LoadCert()
+
+    End Sub
+
+    ''' <summary>
+    ''' Callable from any thread. Failures, such as a form without a handle, are dropped silently.
+    ''' </summary>
+    Public Sub errmsg(ByVal msg As String)
+        Try
+            Dim d As New ListmessDelegate(AddressOf Listmess)
+            Me.Invoke(d, New Object() {msg})
+        Catch err As Exception
+
+        End Try
+    End Sub
+    Public Sub Listmess(ByVal msg As String)
+        Try
+            Dim newmsg As String
+            Dim current As Long
+            Dim lastidx As Long
+            ' Every writer to messages and the log file must lock this same object.
+            SyncLock [lock]
+                current = messages.Items.Count
+                ' Keeps at most 500 entries. At 500, index 0 is removed and current drops to 499,
+                ' which is the index the new item gets.
+                If current >= 500 Then
+                    messages.Items.RemoveAt(0)
+                    current = current - 1
+                End If
+
+                newmsg = CStr(TimeOfDay) & " " & msg
+                messages.Items.Add(newmsg)
+                lastidx = messages.SelectedIndex
+                ' Auto-scroll only when the last item was selected before the add. On an empty
+                ' list, SelectedIndex -1 equals current - 1, so the first message is selected.
+                If lastidx = current - 1 Then
+                    messages.SetSelected(current, True)
+                End If
+                Log(newmsg)
+            End SyncLock
+        Catch err As Exception
+
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' currentlogname must be set by BuildLogName before the first message. The writer opens lazily
+    ''' and is not flushed per line. Lines are cut to 120 characters.
+    ''' </summary>
+    Private Function Log(ByVal msg As String) As Long
+
+
+        If w Is Nothing Then
+            w = File.AppendText(currentlogname)
+        End If
+        Dim lmsg As String
+        If msg.Length > 120 Then
+            lmsg = msg.Substring(0, 120)
+        Else
+            lmsg = msg
+        End If
+        w.WriteLine(lmsg)
+
+    End Function
+
+    ''' <summary>
+    ''' Clearing w makes the next Log call reopen the file under the current name.
+    ''' </summary>
+    Public Sub CloseLog()
+        If Not w Is Nothing Then
+            w.Flush()
+            w.Close()
+            w = Nothing
+        End If
+    End Sub
+
+
+    Private Sub TabPage3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage3.Click
+
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Dim fileName As String
+        fb1.RootFolder = Environment.SpecialFolder.MyComputer
+        fb1.ShowNewFolderButton = True
+        If fb1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            fileName = fb1.SelectedPath
+            localDir.Text = fileName
+        End If
+    End Sub
+
+    Private Sub fb1_HelpRequest(ByVal sender As Object, ByVal e As System.EventArgs) Handles fb1.HelpRequest
+
+    End Sub
+
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim fileName As String
+        fb1.RootFolder = Environment.SpecialFolder.MyComputer
+        fb1.ShowNewFolderButton = True
+        If fb1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            fileName = fb1.SelectedPath
+            sentdir.Text = fileName
+        End If
+    End Sub
+
+
+    Private Sub NotifyMenu_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles NotifyMenu.Opening
+
+    End Sub
+
+    Private Sub StartDirectoryWaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartDirectoryWaToolStripMenuItem.Click
+        If t Is Nothing Then
+            startwatch()
+            fw.shutdown = False
+            errmsg("Operator Started Directory FTP")
+            Thread.Sleep(1000)
+            If t.ThreadState = ThreadState.Running Or t.ThreadState = ThreadState.WaitSleepJoin Then
+                NotifyMenu.Items(0).Text = "Stop Directory Watching"
+                NotifyIcon1.Icon = New System.Drawing.Icon("check.ico")
+                If UseSubs.Checked Then
+                    dirwatchState = "Watching Directories: " & localDir.Text
+                Else
+                    dirwatchState = "Watching Directory: " & localDir.Text
+                End If
+            End If
+        Else
+            If t.ThreadState = ThreadState.Running Or t.ThreadState = ThreadState.WaitSleepJoin Then
+                ' Stopping only sets the flag. The thread is not joined here.
+                fw.shutdown = True
+                errmsg("Operator Stopped Directory FTP")
+                NotifyMenu.Items(0).Text = "Start Directory Watching"
+                NotifyIcon1.Icon = New System.Drawing.Icon("error.ico")
+                dirwatchState = "dirFTPS stopped"
+                running = False
+            Else
+                startwatch()
+                fw.shutdown = False
+                errmsg("Operator Started Directory FTP")
+                Thread.Sleep(1000)
+                If t.ThreadState = ThreadState.Running Or t.ThreadState = ThreadState.WaitSleepJoin Then
+                    NotifyMenu.Items(0).Text = "Stop Directory Watching"
+                    NotifyIcon1.Icon = New System.Drawing.Icon("check.ico")
+                    If UseSubs.Checked Then
+                        dirwatchState = "Watching Directories: " & localDir.Text
+                    Else
+                        dirwatchState = "Watching Directory: " & localDir.Text
+                    End If
+                End If
+
+            End If
+        End If
+    End Sub
+
+    Private Sub ShowWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowWindowToolStripMenuItem.Click
+        NotifyIcon1.Visible = False
+        Me.ShowInTaskbar = True
+        Me.Show()
+    End Sub
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        If Not t Is Nothing Then
+            If t.ThreadState = ThreadState.Running Or t.ThreadState = ThreadState.WaitSleepJoin Then
+                fw.shutdown = True
+            End If
+        End If
+        My.Settings.Save()
+        Application.Exit()
+
+
+    End Sub
+
+    ''' <summary>
+    ''' UI is updated only on a state change. LastState starts at 0, which is ThreadState.Running.
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Dim currentstate As ThreadState
+
+        If Not t Is Nothing Then
+            currentstate = t.ThreadState
+            If Not currentstate = LastState Then
+                If currentstate = ThreadState.Running Or currentstate = ThreadState.WaitSleepJoin Then
+                    NotifyMenu.Items(0).Text = "Stop Directory Watching"
+                    Button1.Text = "STOP"
+                    ' Start stays disabled while the thread runs.
+                    Button1.Enabled = False
+                    NotifyIcon1.Icon = New System.Drawing.Icon("check.ico")
+                    If UseSubs.Checked Then
+                        dirwatchState = "Watching Directories: " & localDir.Text
+                    Else
+                        dirwatchState = "Watching Directory: " & localDir.Text
+                    End If
+                    LastState = currentstate
+                Else
+                    NotifyMenu.Items(0).Text = "Start Directory Watching"
+                    NotifyIcon1.Icon = New System.Drawing.Icon("error.ico")
+                    dirwatchState = "dirFTPS stopped"
+                    Button1.Text = "START"
+                    Button1.Enabled = True
+                    LastState = currentstate
+                End If
+            End If
+        End If
+
+
+    End Sub
+
+
+    Private Sub LogSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogSearch.Click
+        Dim logFile As String
+        fb1.RootFolder = Environment.SpecialFolder.MyComputer
+        fb1.ShowNewFolderButton = True
+        If fb1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            logFile = fb1.SelectedPath
+            LogDir.Text = logFile
+        End If
+    End Sub
+
+    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+        ' Checked every minute, so a new log begins within about a minute after midnight. On the
+        ' first tick lastday is empty, which builds the first name.
+        If Not DateTime.Today.Day.ToString = lastday Then
+            CloseLog()
+            BuildLogName()
+        End If
+    End Sub
+    Public Sub BuildLogName()
+        Dim filename As String
+        currentlogname = LogDir.Text
+        Dim d As New DirectoryInfo(currentlogname)
+        If Not d.Exists Then
+            d.Create()
+        End If
+        If Not currentlogname.EndsWith("\") Then
+            currentlogname = currentlogname + "\"
+        End If
+        ' For 7 March this gives ftplog-03-07.txt. There is no year, so the same date a year later
+        ' appends to the same file.
+        filename = "ftplog-" & DateTime.Today.Month.ToString("D2") & "-" & DateTime.Today.Day.ToString("D2") & ".txt"
+        currentlogname = currentlogname & filename
+        lastday = DateTime.Today.Day.ToString
+
+
+    End Sub
+
+
+    Public Sub LoadCert()
+
+    End Sub
+
+
+    Private Sub NotifyIcon1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseMove
+        ' fw must exist by now. NotifyIcon.Text takes at most 63 characters, and longer text
+        ' throws.
+        NotifyIcon1.Text = dirwatchState & vbCr & fw.ftpstate
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Icon files are relative names, resolved against the current working directory.
+    ''' </summary>
+    Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
+        If dirwatchState = "dirFTPS stopped" Then
+            NotifyIcon1.Icon = New System.Drawing.Icon("error.ico")
+        Else
+            If fw.XferState = "IDLE" Then
+                NotifyIcon1.Icon = New System.Drawing.Icon("check.ico")
+            Else
+                NotifyIcon1.Icon = New System.Drawing.Icon("web-options.ico")
+            End If
+
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sentdir.TextChanged
+
+    End Sub
+
+    Private Sub SentSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SentSearch.Click
+        Dim fileName As String
+        fb1.RootFolder = Environment.SpecialFolder.MyComputer
+        fb1.ShowNewFolderButton = True
+        If fb1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            fileName = fb1.SelectedPath
+            sentdir.Text = fileName
+        End If
+    End Sub
+
+    Private Sub DeleteFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteFile.CheckedChanged
+
+    End Sub
+
+    Private Sub MoveFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveFile.CheckedChanged
+
+    End Sub
+End Class
