@@ -8,7 +8,7 @@ namespace LannoNix {
     [ComImport(), Guid("AA804471-0CB9-4AE3-B886-192560624193"), ComSourceInterfaces(typeof(_ICertificateListEvents))]
     [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed)]
     [ClassInterface(ClassInterfaceType.None)]
-    public class CertificateListClass : ICertificateList, CertificateList, _ICertificateListEvents_Event {
+    public partial class CertificateListClass : ICertificateList, CertificateList, _ICertificateListEvents_Event {
         
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [DispId(4)]

@@ -8,7 +8,7 @@ namespace LannoNix {
     [ComImport(), Guid("93D50104-C927-11D3-912C-00105A17B608")]
     [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed)]
     [ClassInterface(ClassInterfaceType.None)]
-    public class CertificateStoreClass : ICertificateStore, CertificateStore {
+    public partial class CertificateStoreClass : ICertificateStore, CertificateStore {
         
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [DispId(4)]

@@ -9,7 +9,7 @@ namespace LannoNix {
     
     [ComImport(), Guid("93D50102-C927-11D3-912C-00105A17B608"), DefaultMember("Item")]
     [ClassInterface(ClassInterfaceType.None)]
-    public class CertificatesClass : ICertificates, Certificates, IEnumerable {
+    public partial class CertificatesClass : ICertificates, Certificates, IEnumerable {
         
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         [DispId(-4)]

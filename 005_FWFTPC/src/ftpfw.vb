@@ -68,6 +68,19 @@ Partial Public Class ftpfw
         ' per call.
         idletimeout = idletimeout * 60 ' convert to seconds
     End Sub
+    ''' <summary>
+    ''' Starts the folder watcher on a thread of its own, feeding this instance's queue.
+    ''' </summary>
+    Sub startfwThread()
+        MyFw = New FileWatcherC
+        MyFw.q = myqueue
+        MyFw.watchDir = myDir
+        MyFw.includeSubs = IncludeSubs
+        MyFw.parent = Me
+        myfwT = New Threading.Thread(AddressOf MyFw.idle)
+        myfwT.IsBackground = True
+        myfwT.Start()
+    End Sub
     Public Sub dispatch()
         startfwThread()
 
@@ -77,7 +90,7 @@ Partial Public Class ftpfw
             While Not shutdown
                 While myqueue.Count > 0
                     idletimer = 0
-                    If Not (myftp.State = ValriMex.StateConstants.cnstSPYConnected) Then
+                    If Not (myftp.State = ValriMex.StateConstants.tcpConnected) Then
                         ' A failed login ends the dispatcher and tells the watcher to stop.
                         If Connect() = -1 Then
                             ShowStateChange(0)
@@ -174,7 +187,7 @@ skiPFILE:
     End Sub
 
     Private Function Connect() As Integer
-        If Not (myftp.State = ValriMex.StateConstants.cnstSPYConnected) Then
+        If Not (myftp.State = ValriMex.StateConstants.tcpConnected) Then
             myftp.Authentication = Opts.auth
             myftp.Protocol = Opts.proto
             myftp.Passive = Opts.pasv
@@ -224,7 +237,7 @@ skiPFILE:
         Try
             myftp.TimeOut = 5000
             ' Binary type sends the bytes unchanged, with no line-ending conversion.
-            myftp.Type = ValriMex.TypeConstants.cnstSfpTypeBinary
+            myftp.Type = ValriMex.TypeConstants.ftpImage
             XferState = "SENDING"
             myftp.Store(sfn, name)
             OKOK = True
@@ -392,7 +405,7 @@ skiPFILE:
             Dim store As New LannoNix.CertificateStoreClass
             store.Name = "MY"
             log(String.Format(" Looking For Certificate Sn={0} Issuedby= {1}", Opts.ClientCertSN, Opts.ClientCertName))
-            store.Location = LannoNix.StoreLocationConstants.cnstLocLocalMachineStore
+            store.Location = LannoNix.StoreLocationConstants.locationLocalMachine
             store.Refresh()
 
             Dim cnt As Long = store.Certificates.Count

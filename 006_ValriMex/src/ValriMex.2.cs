@@ -81,6 +81,10 @@ namespace ValriMex
 		void Put([MarshalAs(UnmanagedType.BStr), In] string Url, [Optional, In, MarshalAs(UnmanagedType.Struct)] object Source, [Optional, In] int Marker);
 		[DispId(102), MethodImpl(MethodImplOptions.InternalCall)]
 		void ClearCertificate();
+		[DispId(-800)]
+		StateConstants State { [DispId(-800), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(-800), MethodImpl(MethodImplOptions.InternalCall)] set; }
+		[DispId(103)]
+		Certificate Certificate { [DispId(103), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.Interface)] get; [DispId(103), MethodImpl(MethodImplOptions.InternalCall)][param: MarshalAs(UnmanagedType.Interface), In] set; }
 	}
 
 	[ComImport, Guid("BCBDDE0B-C5A6-11D2-AD9C-00105A17B608"), TypeLibType(2), ClassInterface(ClassInterfaceType.None), DefaultMember("Item")]
@@ -124,7 +128,7 @@ namespace ValriMex
 	}
 
 	[ComImport, Guid("E2D81C4E-CE82-11D3-912D-00105A17B608"), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("ValriMex._ISecureFtpEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed)]
-	public class SecureFtpClass : ISecureFtp, SecureFtp, _ISecureFtpEvents_Event
+	public partial class SecureFtpClass : ISecureFtp, SecureFtp, _ISecureFtpEvents_Event
 	{
 		[MethodImpl(MethodImplOptions.InternalCall), DispId(-552)]
 		public extern virtual void About();

@@ -1,0 +1,81 @@
+Imports System.Threading
+
+Public Class Logger
+    Public Messages As New List(Of String)
+    Public States As New List(Of Integer)
+    Public Sub errmsg(ByVal m As String)
+        SyncLock Messages
+            Messages.Add(m)
+        End SyncLock
+    End Sub
+    Public Sub UpdateProgress(ByVal val As Integer, ByVal lvi As Object)
+    End Sub
+    Public Sub SetFTPState(ByVal state As Integer, ByVal lvi As Object)
+        States.Add(state)
+    End Sub
+End Class
+
+Public Class WatchTests
+    Public Shared Function NewDir() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "fwftpc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    Public Shared Function WaitFor(ByVal cond As Func(Of Boolean), ByVal seconds As Integer) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < until
+            If cond() Then Return True
+            Thread.Sleep(100)
+        End While
+        Return cond()
+    End Function
+
+    <Fact>
+    Public Sub WatcherQueuesOldFilesInSubfoldersAndNewFiles()
+        Dim d As String = NewDir()
+        Directory.CreateDirectory(Path.Combine(d, "a", "b"))
+        File.WriteAllText(Path.Combine(d, "top.txt"), "1")
+        File.WriteAllText(Path.Combine(d, "a", "b", "deep.txt"), "2")
+        Dim w As New FWFTPC.FileWatcherC
+        w.q = Queue.Synchronized(New Queue)
+        w.watchDir = d
+        w.includeSubs = True
+        w.parent = New FWFTPC.ftpfw With {.logger = New Logger}
+        Dim t As New Thread(AddressOf w.idle)
+        t.Start()
+        Try
+            Assert.True(WaitFor(Function() w.fw IsNot Nothing AndAlso w.fw.EnableRaisingEvents, 5))
+            Assert.Equal(2, w.q.Count)
+            File.WriteAllText(Path.Combine(d, "new.txt"), "3")
+            Assert.True(WaitFor(Function() w.q.Count = 3, 10))
+            Dim names As New List(Of String)
+            For Each n As String In w.q.ToArray()
+                names.Add(Path.GetFileName(n))
+            Next
+            Assert.Equal({"top.txt", "deep.txt", "new.txt"}, names.ToArray())
+        Finally
+            w.shutdown = True
+            t.Join()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ValidateWaitsUntilAGrowingFileHoldsItsSize()
+        Dim f As String = Path.Combine(NewDir(), "grow.bin")
+        File.WriteAllBytes(f, New Byte(99) {})
+        Dim grower As New Thread(Sub()
+                                     For i As Integer = 1 To 3
+                                         Thread.Sleep(700)
+                                         Using s As New FileStream(f, FileMode.Append)
+                                             s.Write(New Byte(99) {}, 0, 100)
+                                         End Using
+                                     Next
+                                 End Sub)
+        Dim fw As New FWFTPC.ftpfw With {.logger = New Logger}
+        grower.Start()
+        fw.Validate(f)
+        Assert.Equal(400L, fw.filesize)
+        Assert.False(grower.IsAlive)
+    End Sub
+End Class
