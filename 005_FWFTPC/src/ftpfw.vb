@@ -59,7 +59,7 @@ Partial Public Class ftpfw
 
         FtpFinish = New System.Threading.ManualResetEvent(False)
         ' myftp must exist before GetCert, which assigns the certificate to it.
-        If myftp Is Nothing Then myftp = New ValriMex.SecureFtpClass
+        If myftp Is Nothing Then myftp = CreateObject("ValriMex.SecureFtp")
         ' A client certificate is looked up only when a serial number is configured.
         If Opts.ClientCertSN IsNot Nothing Then
             GetCert()
@@ -222,7 +222,7 @@ skiPFILE:
         Dim sfn As String
         ' Only the leaf name is kept. Files with the same name from different subfolders get the
         ' same remote name and the same sentok or senterr path.
-        Dim pa() As String = name.Split("\")
+        Dim pa() As String = name.Split("\"c, "/"c)
         If pa.Length > 0 Then
             sfn = pa(pa.Length - 1)
         Else
@@ -401,8 +401,7 @@ skiPFILE:
         Try
 
             Dim cer As LannoNix.Certificate
-            Dim certs As New LannoNix.CertificateList
-            Dim store As New LannoNix.CertificateStoreClass
+            Dim store As LannoNix.CertificateStore = CreateObject("LannoNix.CertificateStore")
             store.Name = "MY"
             log(String.Format(" Looking For Certificate Sn={0} Issuedby= {1}", Opts.ClientCertSN, Opts.ClientCertName))
             store.Location = LannoNix.StoreLocationConstants.locationLocalMachine
