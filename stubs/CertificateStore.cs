@@ -22,7 +22,7 @@ namespace Stubs
         {
             var location = Location == StoreLocationConstants.locationLocalMachine ? StoreLocation.LocalMachine : StoreLocation.CurrentUser;
             var store = new X509Store(Name, location);
-            store.Open(OpenFlags.ReadOnly | OpenFlags.OpenExistingOnly);
+            store.Open(OpenFlags.ReadOnly);
             try
             {
                 certs.Clear();

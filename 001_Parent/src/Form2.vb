@@ -184,14 +184,15 @@ Public Class Form2
         parms.o.ClientCertName = CertIssuedBy
 
         fw.idletimeout = sd("IdleTime")
+        SetLogDir(sd("Logdir"))
 
 
-        Dim delf As Boolean = sd(17)
+        Dim delf As Boolean = (sd(17) = "1")
         Dim afteropt As FtpParms.AfterSendOption
         If (delf) Then
-            afteropt = FtpParms.AfterSendOption.DELETE
+            afteropt = FtpParms.AfterSendOption.DeleteFile
         Else
-            afteropt = FtpParms.AfterSendOption.MOVE
+            afteropt = FtpParms.AfterSendOption.MoveFile
         End If
 
         Dim LocalDir As String = sd("localDir")
@@ -234,9 +235,10 @@ Public Class Form2
         parms.o.ClientCertSN = ClientSN
         parms.o.ClientCertName = CertIssuedBy
         fw.idletimeout = sd.IdleTime.Text
+        SetLogDir(sd.LogDir.Text)
 
         Dim afteropt As FtpParms.AfterSendOption
-        If (sd.DeleteFile.Checked) Then afteropt = FtpParms.AfterSendOption.DELETE Else afteropt = FtpParms.AfterSendOption.MOVE
+        If (sd.DeleteFile.Checked) Then afteropt = FtpParms.AfterSendOption.DeleteFile Else afteropt = FtpParms.AfterSendOption.MoveFile
 
         fw.Init(sd.localDir.Text, sd.UseSubs.Checked, afteropt, sd.MoveDir.Text, parms)
         Return 0
@@ -281,8 +283,8 @@ Public Class Form2
     End Sub
 
     ''' <summary>
-    ''' Only raises the shutdown flag on each active watcher. Closing does not wait for the threads
-    ''' to end.
+    ''' Only raises the shutdown flag on each active watcher, then flushes the log. Closing does not
+    ''' wait for the threads to end.
     ''' </summary>
     Private Sub Form2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
@@ -296,7 +298,7 @@ Public Class Form2
                 End If
             End If
         Next
-
+        CloseLog()
 
     End Sub
 
@@ -310,6 +312,7 @@ Public Class Form2
         ' mode is chosen.
         nc1.Icon = Nothing
         lock = New System.Threading.Mutex(False)
+        If Not System.IO.File.Exists("dirftp.xsd") Then MakeConfig()
         Me.LoadConfig()
 
         Dim r As DataRow
@@ -494,6 +497,16 @@ Public Class Form2
 
     End Function
     Public toprow As Integer = 0
+
+    ''' <summary>
+    ''' Points the log at ftplog-MM-DD.txt in a folder's Log Directory, as child.BuildLogName names
+    ''' it. The writer reopens under the new name at the next message.
+    ''' </summary>
+    Sub SetLogDir(ByVal logdir As String)
+        CloseLog()
+        If logdir <> "" Then System.IO.Directory.CreateDirectory(logdir)
+        currentlogname = System.IO.Path.Combine(logdir, "ftplog-" & DateTime.Today.ToString("MM-dd") & ".txt")
+    End Sub
 
     Private Sub ToolStripButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         CreateNewDir()

@@ -36,7 +36,7 @@ Public Class child
     ''' value outside the bar's range (0 to 100 by default) throws, and the exception is swallowed
     ''' here.
     ''' </summary>
-    Public Sub Updateprogress(ByVal val As Int32)
+    Public Sub Updateprogress(ByVal val As Int32, Optional ByVal lvi As Object = Nothing)
         Try
             Dim d As New progressDelegate(AddressOf progUpdate)
             Me.Invoke(d, val)
@@ -367,7 +367,43 @@ Public Class child
 
 
     Public Sub LoadCert()
+        setup.LoadCert(ClientCert)
+    End Sub
 
+    ''' <summary>
+    ''' ftpfw reports its login state here; the tray icon and button follow the watcher thread and
+    ''' XferState through Timer1 and Timer3 instead.
+    ''' </summary>
+    Public Sub SetFTPState(ByVal state As Integer, ByVal lvi As Object)
+    End Sub
+
+    ''' <summary>
+    ''' Builds a watcher from the form's fields, as Form2.BuildObj does from setup's, and runs it on t.
+    ''' </summary>
+    Public Sub startwatch()
+        parmc = New FWFTPC.FtpParms
+        parmc.o.auth = Auth.Text
+        parmc.o.cdDir = remDir.Text
+        parmc.o.username = usercode.Text
+        parmc.o.password = Password.Text
+        parmc.o.pasv = UsePasv.Checked
+        parmc.o.hostname = HostName.Text
+        parmc.o.port = Port.Text
+        parmc.o.proto = Proto.Text
+        parmc.o.CertIgnoresig = IgnoreIS.Checked
+        parmc.o.CertIgnoreDT = IgnoreID.Checked
+        parmc.o.CertIgnoreUR = IgnoreUR.Checked
+        GetClientcert(parmc.o.ClientCertSN, parmc.o.ClientCertName)
+        CloseLog()
+        BuildLogName()
+        fw = New FWFTPC.ftpfw
+        fw.logger = Me
+        fw.idletimeout = IdleTime.Text
+        Dim afteropt As FWFTPC.FtpParms.AfterSendOption
+        If DeleteFile.Checked Then afteropt = FWFTPC.FtpParms.AfterSendOption.DeleteFile Else afteropt = FWFTPC.FtpParms.AfterSendOption.MoveFile
+        fw.Init(localDir.Text, UseSubs.Checked, afteropt, sentdir.Text, parmc)
+        t = New Thread(AddressOf fw.dispatch)
+        t.Start()
     End Sub
 
 

@@ -41,8 +41,8 @@ Public Class setup
     UseSubs.Checked = r.Item(14)
     AutoStart.Checked = r.Item(15)
     MoveDir.Text = r.Item(16)
-    ' A true column 17 checks Delete, any other value checks Move.
-    If r.Item(17) Then DeleteFile.Checked = True Else MoveFile.Checked = True
+    ' Column 17 "1" checks Delete, any other value checks Move.
+    If r.Item(17) = "1" Then DeleteFile.Checked = True Else MoveFile.Checked = True
     IdleTime.Text = r.Item(18)
 
   End Sub
@@ -89,14 +89,20 @@ Public Class setup
   End Sub
 
   Sub LoadCert()
+    LoadCert(ClientCert)
+  End Sub
+
+  ''' <summary>
+  ''' Fills a list with the local machine's "MY" certificates; child fills its own list here too.
+  ''' </summary>
+  Shared Sub LoadCert(ByVal ClientCert As ComboBox)
     Try
       Dim certList As CertificateList
       Dim oCert As Certificate
-      certList = New LannoNix.CertificateList
-      Dim MyStore As New LannoNix.CertificateStoreClass
+      Dim MyStore As LannoNix.CertificateStore = CreateObject("LannoNix.CertificateStore")
       MyStore.Name = "MY"
       ' Reads the personal store of the local machine, not of the current user.
-      MyStore.Location = LannoNix.StoreLocationConstants.CERT_SYSTEM_STORE_LOCAL_MACHINE
+      MyStore.Location = LannoNix.StoreLocationConstants.locationLocalMachine
       MyStore.Refresh()
 
       Dim certCount As Long = MyStore.Certificates.Count

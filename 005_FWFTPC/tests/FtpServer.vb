@@ -1,5 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Threading
 
 ''' <summary>
 ''' The real local FTP server of tools/ftpserver.py on 127.0.0.1, with a self-signed certificate made
@@ -9,7 +10,7 @@ Public Class FtpServer
     Implements IDisposable
     Public Const User As String = "ftpuser"
     Public Const Password As String = "ftppass"
-    Public Root As String = WatchTests.NewDir()
+    Public Root As String = NewDir()
     Public Port As Integer
     Private proc As Process
 
@@ -24,13 +25,28 @@ Public Class FtpServer
         End While
         Dim args As String = String.Format("{0} --port {1} --root {2} --user {3} --password {4}", Path.Combine(dir, "tools", "ftpserver.py"), Port, Root, User, Password)
         If tls Then
-            Dim pem As String = Path.Combine(WatchTests.NewDir(), "server")
+            Dim pem As String = Path.Combine(NewDir(), "server")
             Run("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -keyout {0}.key -out {0}.crt -subj /CN=localhost -days 2", pem))
             args &= String.Format(" --cert {0}.crt --key {0}.key", pem)
         End If
         proc = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False})
-        Assert.True(WatchTests.WaitFor(Function() Listening(), 15), "FTP server did not start")
+        Assert.True(WaitFor(Function() Listening(), 15), "FTP server did not start")
     End Sub
+
+    Public Shared Function NewDir() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "fwftpc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    Public Shared Function WaitFor(ByVal cond As Func(Of Boolean), ByVal seconds As Integer) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < until
+            If cond() Then Return True
+            Thread.Sleep(100)
+        End While
+        Return cond()
+    End Function
 
     Private Function Listening() As Boolean
         Try

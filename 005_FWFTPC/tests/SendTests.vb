@@ -31,7 +31,7 @@ Public Class SendTests
     <Fact>
     Public Sub DroppedFileArrivesOverTlsAndMovesToSentok()
         Using server As New FtpServer(True)
-            Dim watched As String = WatchTests.NewDir(), moveDir As String = WatchTests.NewDir()
+            Dim watched As String = FtpServer.NewDir(), moveDir As String = FtpServer.NewDir()
             Dim fw = Start(server, watched, moveDir, FWFTPC.FtpParms.AfterSendOption.MoveFile, 5, FtpServer.Password, True)
             Try
                 Dim data(200000) As Byte
@@ -39,7 +39,7 @@ Public Class SendTests
                 Thread.Sleep(1500)
                 File.WriteAllBytes(Path.Combine(watched, "drop.bin"), data)
                 Dim sent As String = Path.Combine(moveDir, "sentok", "drop.bin")
-                Assert.True(WatchTests.WaitFor(Function() File.Exists(sent), 30), String.Join(vbLf, logger.Messages))
+                Assert.True(FtpServer.WaitFor(Function() File.Exists(sent), 30), String.Join(vbLf, logger.Messages))
                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(server.Root, "drop.bin")))
                 Assert.False(File.Exists(Path.Combine(watched, "drop.bin")))
                 Assert.Equal({1}, logger.States.ToArray())
@@ -52,11 +52,11 @@ Public Class SendTests
     <Fact>
     Public Sub PlainSendWithDeleteFileRemovesTheFile()
         Using server As New FtpServer(False)
-            Dim watched As String = WatchTests.NewDir(), moveDir As String = WatchTests.NewDir()
+            Dim watched As String = FtpServer.NewDir(), moveDir As String = FtpServer.NewDir()
             File.WriteAllText(Path.Combine(watched, "old.txt"), "already there")
             Dim fw = Start(server, watched, moveDir, FWFTPC.FtpParms.AfterSendOption.DeleteFile, 0, FtpServer.Password, False)
             Try
-                Assert.True(WatchTests.WaitFor(Function() File.Exists(Path.Combine(server.Root, "old.txt")) AndAlso Not File.Exists(Path.Combine(watched, "old.txt")), 30), String.Join(vbLf, logger.Messages))
+                Assert.True(FtpServer.WaitFor(Function() File.Exists(Path.Combine(server.Root, "old.txt")) AndAlso Not File.Exists(Path.Combine(watched, "old.txt")), 30), String.Join(vbLf, logger.Messages))
                 Assert.Equal("already there", File.ReadAllText(Path.Combine(server.Root, "old.txt")))
                 Assert.False(File.Exists(Path.Combine(moveDir, "sentok", "old.txt")))
             Finally
@@ -68,9 +68,9 @@ Public Class SendTests
     <Fact>
     Public Sub WrongPasswordReportsStateZeroAndStops()
         Using server As New FtpServer(False)
-            Dim watched As String = WatchTests.NewDir()
+            Dim watched As String = FtpServer.NewDir()
             File.WriteAllText(Path.Combine(watched, "a.txt"), "a")
-            Dim fw = Start(server, watched, WatchTests.NewDir(), FWFTPC.FtpParms.AfterSendOption.MoveFile, 0, "wrong", False)
+            Dim fw = Start(server, watched, FtpServer.NewDir(), FWFTPC.FtpParms.AfterSendOption.MoveFile, 0, "wrong", False)
             Assert.True(fw.mythread.Join(20000))
             Assert.Equal({0}, logger.States.ToArray())
             Assert.Contains(logger.Messages, Function(m) m.Contains("FtpLogin:"))
@@ -81,9 +81,9 @@ Public Class SendTests
     <Fact>
     Public Sub SelfSignedServerCertificateIsRefusedAndLogged()
         Using server As New FtpServer(True)
-            Dim watched As String = WatchTests.NewDir()
+            Dim watched As String = FtpServer.NewDir()
             File.WriteAllText(Path.Combine(watched, "a.txt"), "a")
-            Dim fw = Start(server, watched, WatchTests.NewDir(), FWFTPC.FtpParms.AfterSendOption.MoveFile, 5, FtpServer.Password, False)
+            Dim fw = Start(server, watched, FtpServer.NewDir(), FWFTPC.FtpParms.AfterSendOption.MoveFile, 5, FtpServer.Password, False)
             Assert.True(fw.mythread.Join(20000))
             Assert.Contains(logger.Messages, Function(m) m.EndsWith("The Server's Certificate has not been Validated by a Trusted Root Authority"))
             Assert.Equal({0}, logger.States.ToArray())
@@ -93,7 +93,7 @@ Public Class SendTests
 
     <Fact>
     Public Sub GetCertFindsTheStoreCertificateBySerialAndIssuer()
-        Dim dir As String = WatchTests.NewDir()
+        Dim dir As String = FtpServer.NewDir()
         FtpServer.Run("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -keyout {0}/c.key -out {0}/c.crt -subj /CN=Test-Client-CA -days 2", dir))
         Dim x509 As New X509Certificate2(Path.Combine(dir, "c.crt"))
         Dim store As New X509Store("MY", StoreLocation.LocalMachine)

@@ -16,24 +16,9 @@ Public Class Logger
 End Class
 
 Public Class WatchTests
-    Public Shared Function NewDir() As String
-        Dim d As String = Path.Combine(Path.GetTempPath(), "fwftpc-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(d)
-        Return d
-    End Function
-
-    Public Shared Function WaitFor(ByVal cond As Func(Of Boolean), ByVal seconds As Integer) As Boolean
-        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
-        While DateTime.Now < until
-            If cond() Then Return True
-            Thread.Sleep(100)
-        End While
-        Return cond()
-    End Function
-
     <Fact>
     Public Sub WatcherQueuesOldFilesInSubfoldersAndNewFiles()
-        Dim d As String = NewDir()
+        Dim d As String = FtpServer.NewDir()
         Directory.CreateDirectory(Path.Combine(d, "a", "b"))
         File.WriteAllText(Path.Combine(d, "top.txt"), "1")
         File.WriteAllText(Path.Combine(d, "a", "b", "deep.txt"), "2")
@@ -45,10 +30,10 @@ Public Class WatchTests
         Dim t As New Thread(AddressOf w.idle)
         t.Start()
         Try
-            Assert.True(WaitFor(Function() w.fw IsNot Nothing AndAlso w.fw.EnableRaisingEvents, 5))
+            Assert.True(FtpServer.WaitFor(Function() w.fw IsNot Nothing AndAlso w.fw.EnableRaisingEvents, 5))
             Assert.Equal(2, w.q.Count)
             File.WriteAllText(Path.Combine(d, "new.txt"), "3")
-            Assert.True(WaitFor(Function() w.q.Count = 3, 10))
+            Assert.True(FtpServer.WaitFor(Function() w.q.Count = 3, 10))
             Dim names As New List(Of String)
             For Each n As String In w.q.ToArray()
                 names.Add(Path.GetFileName(n))
@@ -62,7 +47,7 @@ Public Class WatchTests
 
     <Fact>
     Public Sub ValidateWaitsUntilAGrowingFileHoldsItsSize()
-        Dim f As String = Path.Combine(NewDir(), "grow.bin")
+        Dim f As String = Path.Combine(FtpServer.NewDir(), "grow.bin")
         File.WriteAllBytes(f, New Byte(99) {})
         Dim grower As New Thread(Sub()
                                      For i As Integer = 1 To 3
