@@ -229,12 +229,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub ChosenClientCertificateLabelIsFoundAgainAfterRestartAndPrefilled()
-        Dim certDir As String = FtpServer.NewDir()
-        FtpServer.Run("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -keyout {0}/c.key -out {0}/c.crt -subj /CN=Parent-Test-CA -days 2", certDir))
-        Dim x509 As New X509Certificate2(Path.Combine(certDir, "c.crt"))
-        Dim store As New X509Store("MY", StoreLocation.LocalMachine)
-        store.Open(OpenFlags.ReadWrite)
-        store.Add(x509)
+        Dim store As X509Store = Nothing
+        Dim x509 As X509Certificate2 = FtpServer.AddMachineCertificate("Parent-Test-CA", store)
         Try
             Dim label As String = "SN=" & x509.SerialNumber & " - Issuer=Parent-Test-CA"
             Dim f As Form2 = Open()

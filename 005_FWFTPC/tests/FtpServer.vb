@@ -1,5 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Threading
 
 ''' <summary>
@@ -56,6 +57,16 @@ Public Class FtpServer
         Catch ex As SocketException
             Return False
         End Try
+    End Function
+
+    ''' <summary>A self-signed certificate of that common name, put into the local machine's MY store.</summary>
+    Public Shared Function AddMachineCertificate(ByVal cn As String, ByRef store As X509Store) As X509Certificate2
+        Dim dir As String = NewDir()
+        Run("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -keyout {0}/c.key -out {0}/c.crt -subj /CN={1} -days 2", dir, cn))
+        store = New X509Store("MY", StoreLocation.LocalMachine)
+        store.Open(OpenFlags.ReadWrite)
+        AddMachineCertificate = New X509Certificate2(Path.Combine(dir, "c.crt"))
+        store.Add(AddMachineCertificate)
     End Function
 
     Public Shared Sub Run(ByVal cmd As String, ByVal args As String)

@@ -94,11 +94,8 @@ Public Class SendTests
     <Fact>
     Public Sub GetCertFindsTheStoreCertificateBySerialAndIssuer()
         Dim dir As String = FtpServer.NewDir()
-        FtpServer.Run("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -keyout {0}/c.key -out {0}/c.crt -subj /CN=Test-Client-CA -days 2", dir))
-        Dim x509 As New X509Certificate2(Path.Combine(dir, "c.crt"))
-        Dim store As New X509Store("MY", StoreLocation.LocalMachine)
-        store.Open(OpenFlags.ReadWrite)
-        store.Add(x509)
+        Dim store As X509Store = Nothing
+        Dim x509 As X509Certificate2 = FtpServer.AddMachineCertificate("Test-Client-CA", store)
         Try
             Dim parms As New FWFTPC.FtpParms
             parms.o.ClientCertSN = x509.SerialNumber.ToLower()
