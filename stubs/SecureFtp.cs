@@ -162,9 +162,14 @@ namespace Stubs
                 SetState(StateConstants.tcpClosed);
         }
 
+        /// <summary>Raises Error once for a failure, however many callers pass it on.</summary>
         private Exception Fail(Exception ex)
         {
-            Error?.Invoke(ErrorConstants.ptProtocol, ex.Message);
+            if (!ex.Data.Contains("ErrorRaised"))
+            {
+                ex.Data["ErrorRaised"] = true;
+                Error?.Invoke(ErrorConstants.ptProtocol, ex.Message);
+            }
             return ex;
         }
 

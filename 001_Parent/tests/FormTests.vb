@@ -65,12 +65,12 @@ Public Class FormTests
     End Sub
 
     ''' <summary>Saves one folder as AddEntry does, for a later start of Form2 to read.</summary>
-    Private Function SaveRow(ByVal port As Integer, ByVal autoStart As Boolean, ByVal afteropt As String, Optional ByVal cert As String = "") As DataTable
+    Private Function SaveRow(ByVal port As Integer, ByVal autoStart As Boolean, ByVal afteropt As String, Optional ByVal cert As String = "", Optional ByVal localDir As String = Nothing) As DataTable
         Dim f As New Form2
         f.MakeConfig()
         f.LoadConfig()
         f.Config.Rows.Add("", FtpServer.User, FtpServer.Password, port, "127.0.0.1", "0", "0", True, False, False, False, cert,
-                          watched, logDir, False, autoStart, moveDir, afteropt, "5")
+                          If(localDir, watched), logDir, False, autoStart, moveDir, afteropt, "5")
         f.SaveConfig()
         f.Dispose()
         Return f.Config
@@ -172,15 +172,42 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub StartAndStopWatcher()
-        SaveRow(21, False, "2")
-        Dim f As Form2 = Open()
-        f.lv1.Items(0).Selected = True
-        f.StartWatcherToolStripMenuItem.PerformClick()
-        Dim fw As FWFTPC.ftpfw = f.lv1.Items(0).Tag
-        Assert.True(Pump(Function() fw.mythread.IsAlive, 5))
-        f.StopWatcherToolStripMenuItem.PerformClick()
-        Assert.True(Pump(Function() Not fw.mythread.IsAlive, 10))
+    Public Sub StopThenStartWatcherSendsEachNewFileOnce()
+        Using server As New FtpServer(False)
+            SaveRow(server.Port, False, "2")
+            Dim f As Form2 = Open()
+            f.lv1.Items(0).Selected = True
+            f.StartWatcherToolStripMenuItem.PerformClick()
+            Dim fw As FWFTPC.ftpfw = f.lv1.Items(0).Tag
+            Assert.True(Pump(Function() fw.mythread.IsAlive, 5))
+            Pump(Function() False, 2)
+            f.StopWatcherToolStripMenuItem.PerformClick()
+            Assert.True(Pump(Function() Not fw.mythread.IsAlive, 10))
+            f.StartWatcherToolStripMenuItem.PerformClick()
+            Pump(Function() False, 3)
+            File.WriteAllText(Path.Combine(watched, "one.txt"), "1")
+            File.WriteAllText(Path.Combine(watched, "two.txt"), "2")
+            Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "one.txt")) AndAlso File.Exists(Path.Combine(moveDir, "sentok", "two.txt")), 30))
+            Pump(Function() False, 3)
+            Assert.True(fw.mythread.IsAlive)
+            Assert.DoesNotContain(f.messages.Items.Cast(Of String), Function(m) m.Contains("Validation:"))
+            f.StopWatcherToolStripMenuItem.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMissingLocalDirectoryIsLoggedAndTheOtherFolderStillSends()
+        Using server As New FtpServer(False)
+            Dim missing As String = Path.Combine(dir, "no-such-folder")
+            SaveRow(server.Port, True, "2", localDir:=missing)
+            SaveRow(server.Port, True, "2")
+            Dim f As Form2 = Open()
+            Assert.True(Pump(Function() f.messages.Items.Cast(Of String).Any(Function(m) m.Contains("no-such-folder")), 10))
+            File.WriteAllText(Path.Combine(watched, "other.txt"), "other")
+            Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "other.txt")), 30))
+            CType(f.lv1.Items(1).Tag, FWFTPC.ftpfw).shutdown = True
+            CType(f.lv1.Items(0).Tag, FWFTPC.ftpfw).shutdown = True
+        End Using
     End Sub
 
     <Fact>

@@ -14,11 +14,13 @@ Public Class FileWatcherC
 
     ''' <summary>
     ''' Queues files already present before it starts watching, then blocks, checking shutdown once
-    ''' a second. It must therefore run on a thread of its own.
+    ''' a second. It must therefore run on a thread of its own. A folder that cannot be read ends it
+    ''' before it watches; once stopped, it raises no more events.
     ''' </summary>
     Sub idle()
-        CheckForOldFiles(watchDir)
         shutdown = False
+        CheckForOldFiles(watchDir)
+        If shutdown Then Exit Sub
         fw = New FileSystemWatcher
         fw.IncludeSubdirectories = includeSubs
         fw.NotifyFilter = (((NotifyFilters.FileName Or NotifyFilters.DirectoryName) Or NotifyFilters.LastWrite) Or NotifyFilters.CreationTime)
@@ -27,6 +29,7 @@ Public Class FileWatcherC
         While Not shutdown
             System.Threading.Thread.Sleep(1000)
         End While
+        fw.EnableRaisingEvents = False
     End Sub
 
     Private Sub fw_Changed(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs) Handles fw.Changed
@@ -34,26 +37,23 @@ Public Class FileWatcherC
     End Sub
 
     ''' <summary>
-    ''' Only creation queues a path. The file may still be growing at this point, so whoever
-    ''' dequeues it has to wait for it to finish.
+    ''' Only the creation of a file queues its path; a new folder is not sent. The file may still be
+    ''' growing at this point, so whoever dequeues it has to wait for it to finish.
     ''' </summary>
     Private Sub fw_Created(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs) Handles fw.Created
         Dim n As String = e.FullPath
-        q.Enqueue(n)
+        If Not Directory.Exists(n) Then q.Enqueue(n)
     End Sub
 
     Public Sub CheckForOldFiles(ByVal path As String)
         Try
             Dim dd As New DirectoryInfo(path)
-            Dim dirs() As DirectoryInfo = dd.GetDirectories
             Dim files() As FileInfo = dd.GetFiles
             For Each f As FileInfo In files
                 q.Enqueue(f.FullName)
             Next
             ' Subfolders are scanned here whatever includeSubs is set to.
-            For Each d As DirectoryInfo In dirs
-                dirsearch(d)
-            Next
+            dirsearch(dd)
         Catch ex As Exception
             shutdown = True
             parent.log(ex.Message)

@@ -69,9 +69,12 @@ Partial Public Class ftpfw
         idletimeout = idletimeout * 60 ' convert to seconds
     End Sub
     ''' <summary>
-    ''' Starts the folder watcher on a thread of its own, feeding this instance's queue.
+    ''' Starts the folder watcher on a thread of its own, feeding this instance's queue. A restart
+    ''' first waits for the previous watcher to end and empties the queue, which its scan fills again.
     ''' </summary>
     Sub startfwThread()
+        If myfwT IsNot Nothing Then myfwT.Join()
+        myqueue.Clear()
         MyFw = New FileWatcherC
         MyFw.q = myqueue
         MyFw.watchDir = myDir

@@ -66,6 +66,25 @@ Public Class SendTests
     End Sub
 
     <Fact>
+    Public Sub FileInAFolderCreatedWhileWatchingArrives()
+        Using server As New FtpServer(False)
+            Dim watched As String = FtpServer.NewDir(), moveDir As String = FtpServer.NewDir()
+            Dim fw = Start(server, watched, moveDir, FWFTPC.FtpParms.AfterSendOption.MoveFile, 0, FtpServer.Password, False)
+            Try
+                Thread.Sleep(1500)
+                Directory.CreateDirectory(Path.Combine(watched, "newsub"))
+                Thread.Sleep(500)
+                File.WriteAllText(Path.Combine(watched, "newsub", "inner.txt"), "inner")
+                Assert.True(FtpServer.WaitFor(Function() File.Exists(Path.Combine(moveDir, "sentok", "inner.txt")), 30), String.Join(vbLf, logger.Messages))
+                Assert.Equal("inner", File.ReadAllText(Path.Combine(server.Root, "inner.txt")))
+                Assert.True(fw.mythread.IsAlive)
+            Finally
+                [Stop](fw)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordReportsStateZeroAndStops()
         Using server As New FtpServer(False)
             Dim watched As String = FtpServer.NewDir()
@@ -74,6 +93,7 @@ Public Class SendTests
             Assert.True(fw.mythread.Join(20000))
             Assert.Equal({0}, logger.States.ToArray())
             Assert.Contains(logger.Messages, Function(m) m.Contains("FtpLogin:"))
+            Assert.Single(logger.Messages, Function(m) m = "[127.0.0.1] 530 Authentication failed.")
             Assert.True(File.Exists(Path.Combine(watched, "a.txt")))
         End Using
     End Sub

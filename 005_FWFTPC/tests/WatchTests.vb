@@ -21,6 +21,7 @@ Public Class WatchTests
         Dim d As String = FtpServer.NewDir()
         Directory.CreateDirectory(Path.Combine(d, "a", "b"))
         File.WriteAllText(Path.Combine(d, "top.txt"), "1")
+        File.WriteAllText(Path.Combine(d, "a", "first.txt"), "2")
         File.WriteAllText(Path.Combine(d, "a", "b", "deep.txt"), "2")
         Dim w As New FWFTPC.FileWatcherC
         w.q = Queue.Synchronized(New Queue)
@@ -31,14 +32,14 @@ Public Class WatchTests
         t.Start()
         Try
             Assert.True(FtpServer.WaitFor(Function() w.fw IsNot Nothing AndAlso w.fw.EnableRaisingEvents, 5))
-            Assert.Equal(2, w.q.Count)
+            Assert.Equal(3, w.q.Count)
             File.WriteAllText(Path.Combine(d, "new.txt"), "3")
-            Assert.True(FtpServer.WaitFor(Function() w.q.Count = 3, 10))
+            Assert.True(FtpServer.WaitFor(Function() w.q.Count = 4, 10))
             Dim names As New List(Of String)
             For Each n As String In w.q.ToArray()
                 names.Add(Path.GetFileName(n))
             Next
-            Assert.Equal({"top.txt", "deep.txt", "new.txt"}, names.ToArray())
+            Assert.Equal({"top.txt", "first.txt", "deep.txt", "new.txt"}, names.ToArray())
         Finally
             w.shutdown = True
             t.Join()
