@@ -170,6 +170,7 @@ Partial Class child
         'ClientCert
         '
         Me.ClientCert.FormattingEnabled = True
+        Me.ClientCert.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "ClientCert", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.ClientCert.Location = New System.Drawing.Point(6, 19)
         Me.ClientCert.Name = "ClientCert"
         Me.ClientCert.Size = New System.Drawing.Size(257, 21)
@@ -190,6 +191,8 @@ Partial Class child
         'IgnoreIS
         '
         Me.IgnoreIS.AutoSize = True
+        Me.IgnoreIS.Checked = Global.Parent.My.MySettings.Default.IgnoreIS
+        Me.IgnoreIS.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "IgnoreIS", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.IgnoreIS.Location = New System.Drawing.Point(31, 47)
         Me.IgnoreIS.Name = "IgnoreIS"
         Me.IgnoreIS.Size = New System.Drawing.Size(138, 17)
@@ -200,6 +203,8 @@ Partial Class child
         'IgnoreID
         '
         Me.IgnoreID.AutoSize = True
+        Me.IgnoreID.Checked = Global.Parent.My.MySettings.Default.IgnoreID
+        Me.IgnoreID.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "IgnoreID", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.IgnoreID.Location = New System.Drawing.Point(31, 70)
         Me.IgnoreID.Name = "IgnoreID"
         Me.IgnoreID.Size = New System.Drawing.Size(116, 17)
@@ -210,6 +215,8 @@ Partial Class child
         'IgnoreUR
         '
         Me.IgnoreUR.AutoSize = True
+        Me.IgnoreUR.Checked = Global.Parent.My.MySettings.Default.IgnoreUR
+        Me.IgnoreUR.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "IgnoreUR", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.IgnoreUR.Location = New System.Drawing.Point(31, 24)
         Me.IgnoreUR.Name = "IgnoreUR"
         Me.IgnoreUR.Size = New System.Drawing.Size(131, 17)
@@ -223,7 +230,8 @@ Partial Class child
         Me.HostName.Name = "HostName"
         Me.HostName.Size = New System.Drawing.Size(99, 20)
         Me.HostName.TabIndex = 14
-        Me.HostName.Text = "server2k3"
+        Me.HostName.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "HostName", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.HostName.Text = Global.Parent.My.MySettings.Default.HostName
         '
         'Label7
         '
@@ -240,7 +248,8 @@ Partial Class child
         Me.Port.Name = "Port"
         Me.Port.Size = New System.Drawing.Size(51, 20)
         Me.Port.TabIndex = 12
-        Me.Port.Text = "990"
+        Me.Port.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "Port", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Port.Text = Global.Parent.My.MySettings.Default.Port
         '
         'Label6
         '
@@ -258,7 +267,8 @@ Partial Class child
         Me.Password.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.Password.Size = New System.Drawing.Size(99, 20)
         Me.Password.TabIndex = 10
-        Me.Password.Text = "OMED"
+        Me.Password.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "Password", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Password.Text = Global.Parent.My.MySettings.Default.Password
         '
         'Label5
         '
@@ -275,7 +285,8 @@ Partial Class child
         Me.usercode.Name = "usercode"
         Me.usercode.Size = New System.Drawing.Size(99, 20)
         Me.usercode.TabIndex = 8
-        Me.usercode.Text = "DEMO"
+        Me.usercode.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "usercode", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.usercode.Text = Global.Parent.My.MySettings.Default.usercode
         '
         'Label4
         '
@@ -292,7 +303,8 @@ Partial Class child
         Me.Proto.Name = "Proto"
         Me.Proto.Size = New System.Drawing.Size(37, 20)
         Me.Proto.TabIndex = 6
-        Me.Proto.Text = "0"
+        Me.Proto.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "Proto", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Proto.Text = Global.Parent.My.MySettings.Default.Proto
         '
         'Label3
         '
@@ -306,6 +318,8 @@ Partial Class child
         'UsePasv
         '
         Me.UsePasv.AutoSize = True
+        Me.UsePasv.Checked = Global.Parent.My.MySettings.Default.UsePasv
+        Me.UsePasv.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "UsePasv", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.UsePasv.Location = New System.Drawing.Point(396, 15)
         Me.UsePasv.Name = "UsePasv"
         Me.UsePasv.Size = New System.Drawing.Size(76, 17)
@@ -319,7 +333,8 @@ Partial Class child
         Me.Auth.Name = "Auth"
         Me.Auth.Size = New System.Drawing.Size(37, 20)
         Me.Auth.TabIndex = 3
-        Me.Auth.Text = "5"
+        Me.Auth.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "Auth", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Auth.Text = Global.Parent.My.MySettings.Default.Auth
         '
         'Label2
         '
@@ -336,7 +351,8 @@ Partial Class child
         Me.remDir.Name = "remDir"
         Me.remDir.Size = New System.Drawing.Size(99, 20)
         Me.remDir.TabIndex = 1
-        Me.remDir.Text = "/"
+        Me.remDir.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "remDir", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.remDir.Text = Global.Parent.My.MySettings.Default.remDir
         '
         'Label1
         '
@@ -370,6 +386,8 @@ Partial Class child
         'AutoStart
         '
         Me.AutoStart.AutoSize = True
+        Me.AutoStart.Checked = Global.Parent.My.MySettings.Default.AutoStart
+        Me.AutoStart.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "AutoStart", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.AutoStart.Location = New System.Drawing.Point(280, 50)
         Me.AutoStart.Name = "AutoStart"
         Me.AutoStart.Size = New System.Drawing.Size(167, 17)
@@ -392,7 +410,8 @@ Partial Class child
         Me.LogDir.Name = "LogDir"
         Me.LogDir.Size = New System.Drawing.Size(100, 20)
         Me.LogDir.TabIndex = 10
-        Me.LogDir.Text = "c:\logs"
+        Me.LogDir.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "LogDir", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.LogDir.Text = Global.Parent.My.MySettings.Default.LogDir
         '
         'Label11
         '
@@ -409,7 +428,8 @@ Partial Class child
         Me.IdleTime.Name = "IdleTime"
         Me.IdleTime.Size = New System.Drawing.Size(33, 20)
         Me.IdleTime.TabIndex = 8
-        Me.IdleTime.Text = "3"
+        Me.IdleTime.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "IdleTime", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.IdleTime.Text = Global.Parent.My.MySettings.Default.IdleTime
         '
         'Label10
         '
@@ -423,6 +443,8 @@ Partial Class child
         'UseSubs
         '
         Me.UseSubs.AutoSize = True
+        Me.UseSubs.Checked = Global.Parent.My.MySettings.Default.UseSubs
+        Me.UseSubs.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "UseSubs", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.UseSubs.Location = New System.Drawing.Point(280, 21)
         Me.UseSubs.Name = "UseSubs"
         Me.UseSubs.Size = New System.Drawing.Size(131, 17)
@@ -445,7 +467,8 @@ Partial Class child
         Me.localDir.Name = "localDir"
         Me.localDir.Size = New System.Drawing.Size(100, 20)
         Me.localDir.TabIndex = 1
-        Me.localDir.Text = "c:\autoftp"
+        Me.localDir.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "localDir", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.localDir.Text = Global.Parent.My.MySettings.Default.localDir
         '
         'Label8
         '
@@ -537,6 +560,8 @@ Partial Class child
         'DeleteFile
         '
         Me.DeleteFile.AutoSize = True
+        Me.DeleteFile.Checked = Global.Parent.My.MySettings.Default.DeleteFile
+        Me.DeleteFile.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Global.Parent.My.MySettings.Default, "DeleteFile", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.DeleteFile.Location = New System.Drawing.Point(27, 24)
         Me.DeleteFile.Name = "DeleteFile"
         Me.DeleteFile.Size = New System.Drawing.Size(75, 17)
@@ -571,7 +596,8 @@ Partial Class child
         Me.sentdir.Name = "sentdir"
         Me.sentdir.Size = New System.Drawing.Size(100, 20)
         Me.sentdir.TabIndex = 8
-        Me.sentdir.Text = "c:\sent"
+        Me.sentdir.DataBindings.Add(New System.Windows.Forms.Binding("Text", Global.Parent.My.MySettings.Default, "sentdir", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.sentdir.Text = Global.Parent.My.MySettings.Default.sentdir
         '
         'child
         '

@@ -87,13 +87,19 @@ Public Class child
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Under Mono a change of ShowInTaskbar recreates the window and raises Load again; [lock] is
+        ' set by the first Load only, so the rest runs once.
+        If [lock] IsNot Nothing Then Exit Sub
         [lock] = New Mutex(False)
         dirwatchState = "dirFTPS stopped"
         components = New System.ComponentModel.Container
 
-        ' One minute. Timer2 drives the daily log rollover.
+        ' One minute. Timer2 drives the daily log rollover; Timer1 and Timer3 the button, tray menu
+        ' and tray icon.
         Timer2.Interval = 60000
         Timer2.Enabled = True
+        Timer1.Enabled = True
+        Timer3.Enabled = True
         LoadDefaults()
 
         If AutoStart.Checked Then
@@ -118,9 +124,14 @@ Public Class child
 
 
     End Sub
+    ''' <summary>
+    ''' The option fields are bound to My.Settings; the chosen certificate is selected again once the
+    ''' list is filled.
+    ''' </summary>
     Public Sub LoadDefaults()
 
         LoadCert()
+        ClientCert.Text = My.Settings.ClientCert
 
     End Sub
 
@@ -287,6 +298,8 @@ Public Class child
             End If
         End If
         My.Settings.Save()
+        CloseLog()
+        NotifyIcon1.Dispose()
         Application.Exit()
 
 
@@ -408,9 +421,13 @@ Public Class child
 
 
     Private Sub NotifyIcon1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseMove
-        ' fw must exist by now. NotifyIcon.Text takes at most 63 characters, and longer text
-        ' throws.
-        NotifyIcon1.Text = dirwatchState & vbCr & fw.ftpstate
+        ' Before the first start there is no fw. NotifyIcon.Text takes at most 63 characters, and
+        ' longer text throws.
+        If fw Is Nothing Then
+            NotifyIcon1.Text = dirwatchState
+        Else
+            NotifyIcon1.Text = dirwatchState & vbCr & fw.ftpstate
+        End If
 
     End Sub
 

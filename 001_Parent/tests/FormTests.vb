@@ -23,6 +23,7 @@ Public Class FormTests
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If TypeOf f Is Form2 Then f.Close()
+            If TypeOf f Is child Then f.Dispose()
         Next
         Environment.CurrentDirectory = oldDir
     End Sub
@@ -226,23 +227,27 @@ Public Class FormTests
         Assert.EndsWith("message 510", log.Last())
     End Sub
 
+    Private Sub FillChild(ByVal c As child, ByVal port As Integer)
+        c.HostName.Text = "127.0.0.1"
+        c.Port.Text = port
+        c.usercode.Text = FtpServer.User
+        c.Password.Text = FtpServer.Password
+        c.Auth.Text = "0"
+        c.Proto.Text = "0"
+        c.UsePasv.Checked = True
+        c.localDir.Text = watched
+        c.LogDir.Text = logDir
+        c.sentdir.Text = moveDir
+        c.MoveFile.Checked = True
+        c.IdleTime.Text = "5"
+    End Sub
+
     <Fact>
     Public Sub ChildStartSendsAFile()
         Using server As New FtpServer(False)
             Dim c As New child
-            c.HostName.Text = "127.0.0.1"
-            c.Port.Text = server.Port
-            c.usercode.Text = FtpServer.User
-            c.Password.Text = FtpServer.Password
-            c.Auth.Text = "0"
-            c.Proto.Text = "0"
-            c.UsePasv.Checked = True
-            c.localDir.Text = watched
-            c.LogDir.Text = logDir
-            c.sentdir.Text = moveDir
-            c.MoveFile.Checked = True
-            c.IdleTime.Text = "5"
             c.Show()
+            FillChild(c, server.Port)
             c.Button1.PerformClick()
             File.WriteAllText(Path.Combine(watched, "child.txt"), "child")
             Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "child.txt")), 30))
@@ -252,6 +257,81 @@ Public Class FormTests
             Assert.Contains("Sent OK", File.ReadAllText(Path.Combine(logDir, "ftplog-" & DateTime.Today.ToString("MM-dd") & ".txt")))
             c.Dispose()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChildFieldsSavedWithAutoStartComeBackAndSendByThemselves()
+        Dim settings = Global.Parent.My.MySettings.Default
+        Using server As New FtpServer(False)
+            Try
+                Dim first As New child
+                first.Show()
+                ' As a user does, each options tab is shown before its fields are changed.
+                For i As Integer = 1 To 2
+                    first.TabControl1.SelectedIndex = i
+                    Application.DoEvents()
+                Next
+                FillChild(first, server.Port)
+                first.AutoStart.Checked = True
+                settings.Save()
+                first.Dispose()
+                settings.Reload()
+                File.WriteAllText(Path.Combine(watched, "auto.txt"), "auto")
+                Dim c As New child
+                c.Show()
+                Assert.Equal(server.Port.ToString(), c.Port.Text)
+                Assert.True(c.AutoStart.Checked)
+                Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "auto.txt")), 30))
+                Assert.Equal("auto", File.ReadAllText(Path.Combine(server.Root, "auto.txt")))
+                c.fw.shutdown = True
+                c.Dispose()
+            Finally
+                settings.Reset()
+                settings.Save()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChildTimer1ShowsStopAndTheTrayMenuStopsTheWatcher()
+        Dim c As New child
+        c.Show()
+        FillChild(c, 21)
+        c.Button1.PerformClick()
+        Assert.True(Pump(Function() c.Button1.Text = "STOP" AndAlso Not c.Button1.Enabled, 10))
+        Assert.Equal("Stop Directory Watching", c.NotifyMenu.Items(0).Text)
+        c.NotifyMenu.Items(0).PerformClick()
+        Assert.True(Pump(Function() Not c.t.IsAlive, 10))
+        Assert.True(Pump(Function() c.Button1.Text = "START" AndAlso c.Button1.Enabled, 10))
+        c.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ChildHiddenToTheTrayAndShownAgainKeepsOneWatcherAndOneCertificateList()
+        Dim settings = Global.Parent.My.MySettings.Default
+        Try
+            settings.localDir = watched
+            settings.LogDir = logDir
+            settings.Port = "21"
+            settings.HostName = "127.0.0.1"
+            settings.AutoStart = True
+            Dim c As New child
+            c.Show()
+            Dim watcher As Thread = c.t, certs As Integer = c.ClientCert.Items.Count
+            Assert.True(watcher.IsAlive)
+            c.Close()
+            Application.DoEvents()
+            Assert.False(c.Visible)
+            c.ShowWindowToolStripMenuItem.PerformClick()
+            Application.DoEvents()
+            Assert.Same(watcher, c.t)
+            Assert.Equal(certs, c.ClientCert.Items.Count)
+            Assert.StartsWith("Watching Directory", c.dirwatchState)
+            c.fw.shutdown = True
+            c.Dispose()
+        Finally
+            settings.Reset()
+        End Try
     End Sub
 
     <Fact>
