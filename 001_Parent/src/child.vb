@@ -422,20 +422,22 @@ Public Class child
 
     Private Sub NotifyIcon1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseMove
         ' Before the first start there is no fw. NotifyIcon.Text takes at most 63 characters, and
-        ' longer text throws.
+        ' longer text throws, so the text is cut to that length.
         If fw Is Nothing Then
             NotifyIcon1.Text = dirwatchState
         Else
-            NotifyIcon1.Text = dirwatchState & vbCr & fw.ftpstate
+            NotifyIcon1.Text = Strings.Left(dirwatchState & vbCr & fw.ftpstate, 63)
         End If
 
     End Sub
 
 
     ''' <summary>
-    ''' Icon files are relative names, resolved against the current working directory.
+    ''' Icon files are relative names, resolved against the current working directory. Each tick
+    ''' loads a new icon and releases the one it replaces.
     ''' </summary>
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
+        Dim old As System.Drawing.Icon = NotifyIcon1.Icon
         If dirwatchState = "dirFTPS stopped" Then
             NotifyIcon1.Icon = New System.Drawing.Icon("error.ico")
         Else
@@ -446,6 +448,7 @@ Public Class child
             End If
 
         End If
+        If old IsNot Nothing Then old.Dispose()
 
 
     End Sub

@@ -307,6 +307,23 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub ChildTrayHoverShowsTheStateBeforeAndWhileWatching()
+        Dim c As New child
+        c.Show()
+        FillChild(c, 21)
+        Dim hover As Reflection.MethodInfo = GetType(NotifyIcon).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim move As New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)
+        hover.Invoke(c.NotifyIcon1, {move})
+        Assert.Equal("dirFTPS stopped", c.NotifyIcon1.Text)
+        c.Button1.PerformClick()
+        Assert.True(Pump(Function() c.dirwatchState.StartsWith("Watching Directory"), 10))
+        hover.Invoke(c.NotifyIcon1, {move})
+        Assert.Equal(("Watching Directory: " & watched).Substring(0, 63), c.NotifyIcon1.Text)
+        c.fw.shutdown = True
+        c.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ChildHiddenToTheTrayAndShownAgainKeepsOneWatcherAndOneCertificateList()
         Dim settings = Global.Parent.My.MySettings.Default
         Try

@@ -112,6 +112,13 @@ Partial Public Class ftpfw
 
                     fn = myqueue.Dequeue()
                     Validate(fn)
+                    ' A failed validation or a stop ends the dispatcher before the file is sent; a
+                    ' file removed or renamed since it was queued is skipped.
+                    If shutdown Then
+                        MyFw.shutdown = True
+                        Exit Sub
+                    End If
+                    If Not File.Exists(fn) Then Continue While
                     ' Reset must come before FtpFile, because FtpFile sets the event when it ends.
                     ' A signal left over from the previous file would otherwise end the wait at
                     ' once.
@@ -148,6 +155,7 @@ Partial Public Class ftpfw
     Public Sub Validate(ByVal name As String)
         ' make sure wer can read file
         Dim fi As System.IO.FileInfo = New FileInfo(name)
+        If Not fi.Exists Then Exit Sub
         Dim s As Int64
         Dim n As Int64 = fi.Length
         Dim cnt As Integer = 0
@@ -162,10 +170,13 @@ Partial Public Class ftpfw
                 fs.Close()
             Catch ex As IOException
                 errmsg = ex.Message
-                ' A sharing lock is detected only by this text in the message. The pass is skipped
-                ' without counting, so a file that stays locked is waited on indefinitely.
-                If errmsg.Contains("another process") Then
+                ' A sharing or lock violation (Win32 error 32 or 33, in any language) skips the pass
+                ' without counting, so a file that stays locked is waited on until the watcher stops.
+                If (ex.HResult And &HFFFF) = 32 Or (ex.HResult And &HFFFF) = 33 Then
+                    If shutdown Then Exit Sub
                     GoTo skiPFILE
+                ElseIf Not File.Exists(name) Then
+                    Exit Sub
                 Else
                     log("Validation:" + errmsg)
                     shutdown = True

@@ -85,6 +85,49 @@ Public Class SendTests
     End Sub
 
     <Fact>
+    Public Sub AFileRemovedBeforeItIsValidatedIsSkippedAndTheNextIsSent()
+        Using server As New FtpServer(False)
+            Dim watched As String = FtpServer.NewDir(), moveDir As String = FtpServer.NewDir()
+            ' The scan queues a folder's own files before its subfolders': first, gone, kept.
+            Directory.CreateDirectory(Path.Combine(watched, "sub", "z"))
+            File.WriteAllText(Path.Combine(watched, "first.txt"), "1")
+            File.WriteAllText(Path.Combine(watched, "sub", "gone.txt"), "2")
+            File.WriteAllText(Path.Combine(watched, "sub", "z", "kept.txt"), "3")
+            Dim fw = Start(server, watched, moveDir, FWFTPC.FtpParms.AfterSendOption.MoveFile, 0, FtpServer.Password, False)
+            Try
+                ' State 1 comes just before first.txt is validated, which takes two seconds.
+                Assert.True(FtpServer.WaitFor(Function() logger.States.Contains(1), 10))
+                File.Delete(Path.Combine(watched, "sub", "gone.txt"))
+                Assert.True(FtpServer.WaitFor(Function() File.Exists(Path.Combine(moveDir, "sentok", "kept.txt")), 30), String.Join(vbLf, logger.Messages))
+                Assert.True(fw.mythread.IsAlive)
+                Assert.False(File.Exists(Path.Combine(server.Root, "gone.txt")))
+            Finally
+                [Stop](fw)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALockedFileIsWaitedOnAndSentOnceReleased()
+        Using server As New FtpServer(False)
+            Dim watched As String = FtpServer.NewDir(), moveDir As String = FtpServer.NewDir()
+            Dim locked As String = Path.Combine(watched, "locked.txt")
+            File.WriteAllText(locked, "in use")
+            Dim fw As FWFTPC.ftpfw
+            Using hold As New FileStream(locked, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                fw = Start(server, watched, moveDir, FWFTPC.FtpParms.AfterSendOption.MoveFile, 0, FtpServer.Password, False)
+                Assert.False(fw.mythread.Join(4000))
+            End Using
+            Try
+                Assert.True(FtpServer.WaitFor(Function() File.Exists(Path.Combine(moveDir, "sentok", "locked.txt")), 30), String.Join(vbLf, logger.Messages))
+                Assert.Equal("in use", File.ReadAllText(Path.Combine(server.Root, "locked.txt")))
+            Finally
+                [Stop](fw)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordReportsStateZeroAndStops()
         Using server As New FtpServer(False)
             Dim watched As String = FtpServer.NewDir()
