@@ -14,7 +14,7 @@ namespace ValriMex
     /// A reference to the certificate store that holds the certificates used for SSL/TLS authentication.
     /// </remarks>
     [ComImport()]
-    [TypeLibType((short) 4160)]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [Guid("93D50103-C927-11D3-912C-00105A17B608")]
     public interface ICertificateStore
     {
@@ -56,9 +56,9 @@ namespace ValriMex
     }
 
     /// <summary>CertificateStore Class Interop object</summary>
-    [TypeLibType((short) 6)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FLicensed)]
     [ComImport()]
-    [ClassInterface((short) 0)]
+    [ClassInterface(ClassInterfaceType.None)]
     [Guid("93D50104-C927-11D3-912C-00105A17B608")]
     public class CertificateStoreClass : ICertificateStore, CertificateStore
     {

@@ -16,7 +16,7 @@ namespace ValriMex
     /// The Certificates collection is used to store a list of certificates.
     /// </remarks>
     [ComImport()]
-    [TypeLibType((short) 4176)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [DefaultMember("Item")]
     [Guid("93D50101-C927-11D3-912C-00105A17B608")]
     public interface ICertificates : IEnumerable
@@ -26,7 +26,7 @@ namespace ValriMex
         int Count { [MethodImpl(MethodImplOptions.InternalCall)] [DispId(1)] get; }
         /// <summary>Returns an IEnumVARIANT object to enumerate the collection</summary>
         [MethodImpl(MethodImplOptions.InternalCall)]
-        [TypeLibFunc((short) 1)]
+        [TypeLibFunc(TypeLibFuncFlags.FRestricted)]
         [DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         new IEnumerator GetEnumerator();

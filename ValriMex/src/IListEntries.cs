@@ -15,14 +15,14 @@ namespace ValriMex
     /// </remarks>
     [ComImport()]
     [DefaultMember("Item")]
-    [TypeLibType((short) 4160)]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [Guid("BCBDDE0A-C5A6-11D2-AD9C-00105A17B608")]
     public interface IListEntries : IEnumerable
     {
         /// <summary>Returns an IEnumVARIANT object to enumerate the collection</summary>
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(-4)]
-        [TypeLibFunc((short) 1)]
+        [TypeLibFunc(TypeLibFuncFlags.FRestricted)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         new IEnumerator GetEnumerator();
 

@@ -12,7 +12,7 @@ namespace ValriMex
     /// <summary>Definition of Certificate interface</summary>
     /// <remarks>A certificate used for SSL/TLS authentication.</remarks>
     [ComImport()]
-    [TypeLibType((short) 4160)]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [Guid("93D50100-C927-11D3-912C-00105A17B608")]
     public interface Certificate
     {
@@ -21,7 +21,7 @@ namespace ValriMex
     /// <summary>Definition of ListEntry interface</summary>
     /// <remarks>One entry of a directory listing.</remarks>
     [ComImport()]
-    [TypeLibType((short) 4160)]
+    [TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     [Guid("BCBDDE08-C5A6-11D2-AD9C-00105A17B608")]
     public interface ListEntry
     {
@@ -96,7 +96,7 @@ namespace ValriMex
     /// <summary>Events of the SecureFtp control</summary>
     [ComEventInterface(typeof(_ISecureFtpEvents), typeof(_ISecureFtpEvents_EventProvider))]
     [ComVisible(false)]
-    [TypeLibType((short) 16)]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _ISecureFtpEvents_Event
     {
         event _ISecureFtpEvents_ErrorEventHandler Error;

@@ -87,10 +87,10 @@ namespace ValriMex
 		Certificate Certificate { [DispId(103), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.Interface)] get; [DispId(103), MethodImpl(MethodImplOptions.InternalCall)][param: MarshalAs(UnmanagedType.Interface), In] set; }
 	}
 
-	[ComImport, Guid("BCBDDE0B-C5A6-11D2-AD9C-00105A17B608"), TypeLibType(2), ClassInterface(ClassInterfaceType.None), DefaultMember("Item")]
+	[ComImport, Guid("BCBDDE0B-C5A6-11D2-AD9C-00105A17B608"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), DefaultMember("Item")]
 	public class ListEntriesClass : IListEntries, ListEntries, IEnumerable
 	{
-		[DispId(-4), TypeLibFunc(1), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
+		[DispId(-4), TypeLibFunc(TypeLibFuncFlags.FRestricted), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType = "System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=2.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
 		public extern virtual IEnumerator GetEnumerator();
 		[DispId(0), MethodImpl(MethodImplOptions.InternalCall)][return: MarshalAs(UnmanagedType.Interface)]
 		public extern virtual ListEntry Item([MarshalAs(UnmanagedType.Struct), In] object Index);
