@@ -40,7 +40,7 @@ namespace LannoNix {
         private void Init() {
             IConnectionPoint tmp = null;
             this.m_ConnectionPointContainer.FindConnectionPoint(ref _ICertificateListEvents_EventProvider.m__ICertificateListEventsGuid, out tmp);
-            this.m_ConnectionPoint = ((IConnectionPoint)(tmp));
+            this.m_ConnectionPoint = tmp;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -10,14 +10,14 @@ namespace ValriMex
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[System.Runtime.InteropServices.DispId(6)]
 		[System.Runtime.InteropServices.PreserveSig]
-		new void Error(
+		void Error(
 						ValriMex.ErrorConstants Number,
 						[System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Description);
 
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[System.Runtime.InteropServices.DispId(7)]
 		[System.Runtime.InteropServices.PreserveSig]
-		new void Progress(
+		void Progress(
 					[System.Runtime.InteropServices.In] ValriMex.CommandConstants FtpCmd,
 										[System.Runtime.InteropServices.In] ValriMex.StatusConstants Status,
 											[System.Runtime.InteropServices.In][System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string Reply,
@@ -27,17 +27,17 @@ namespace ValriMex
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[System.Runtime.InteropServices.DispId(8)]
 		[System.Runtime.InteropServices.PreserveSig]
-		new void State();
+		void State();
 
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[System.Runtime.InteropServices.DispId(100)]
 		[System.Runtime.InteropServices.PreserveSig]
-		new void Certificate();
+		void Certificate();
 
 		[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		[System.Runtime.InteropServices.DispId(101)]
 		[System.Runtime.InteropServices.PreserveSig]
-		new void Authenticate(
+		void Authenticate(
 						[System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Interface)] Certificate RemoteCertificate,
 								bool TrustedRoot,
 									bool ValidDate,

@@ -47,7 +47,7 @@ namespace ValriMex
             System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = null;
             System.Guid guid = new System.Guid(0xE2D81C4F, 0xCE82, 0x11D3, 0x91, 0x2D, 0x00, 0x10, 0x5A, 0x17, 0xB6, 0x08);
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
