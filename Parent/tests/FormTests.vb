@@ -108,6 +108,8 @@ Public Class FormTests
             Assert.Equal(2, f.lv1.Items.Count)
             Dim auto As FWFTPC.ftpfw = f.lv1.Items(0).Tag, manual As FWFTPC.ftpfw = f.lv1.Items(1).Tag
             Assert.Equal(ThreadState.Unstarted, manual.mythread.ThreadState)
+            ' A file is dropped once the watcher, on a thread of its own, has scanned and watches.
+            Pump(Function() False, 2)
             File.WriteAllText(Path.Combine(watched, "saved.txt"), "saved")
             Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "saved.txt")), 30))
             Assert.Equal("saved", File.ReadAllText(Path.Combine(server.Root, "saved.txt")))
@@ -128,6 +130,7 @@ Public Class FormTests
             Dim row As DataRow = Saved().Rows(0)
             Assert.Equal(watched, row("localdir"))
             Assert.Equal("1", row("afteropt"))
+            Pump(Function() False, 2)
             File.WriteAllText(Path.Combine(watched, "new.txt"), "new")
             Assert.True(Pump(Function() File.Exists(Path.Combine(server.Root, "new.txt")) AndAlso Not File.Exists(Path.Combine(watched, "new.txt")), 30))
             Assert.False(File.Exists(Path.Combine(moveDir, "sentok", "new.txt")))
@@ -249,6 +252,7 @@ Public Class FormTests
             c.Show()
             FillChild(c, server.Port)
             c.Button1.PerformClick()
+            Pump(Function() False, 2)
             File.WriteAllText(Path.Combine(watched, "child.txt"), "child")
             Assert.True(Pump(Function() File.Exists(Path.Combine(moveDir, "sentok", "child.txt")), 30))
             Assert.Equal("child", File.ReadAllText(Path.Combine(server.Root, "child.txt")))
