@@ -341,9 +341,9 @@ skiPFILE:
         Dim cnt As Long = Count
         Dim c As Long
         Select Case FtpCmd
-            Case 15 ' Dart ftp.STOR
+            Case ValriMex.CommandConstants.ftpStore
                 Select Case Status
-                    Case 1 ' Transferring
+                    Case ValriMex.StatusConstants.ftpInProgress
                         ' For example, 512 of 2048 bytes gives 25. Only values above 1 that differ
                         ' from the last reported value go to the progress display.
                         c = (cnt / size1) * 100

@@ -200,14 +200,8 @@ Public Class Form2
         Dim moveDir As String
         moveDir = sd("moveDir")
         Dim UseSubs As Boolean = sd("UseSubs")
-        Dim usesub As Boolean
-        If (UseSubs) Then
-            usesub = True
-        Else
-            usesub = False
-        End If
 
-        fw.Init(LocalDir, usesub, afteropt, moveDir, parms)
+        fw.Init(LocalDir, UseSubs, afteropt, moveDir, parms)
 
         Return 0
     End Function

@@ -54,7 +54,7 @@ Public Class child
     ''' A user close only hides the form to the tray. Application.Exit and system shutdown arrive
     ''' with other reasons, so the form really closes.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub child_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
             Me.ShowInTaskbar = False
@@ -75,18 +75,17 @@ Public Class child
             Dim sp() As String
             sp = sel.Split("=")
             Dim sp2() As String
-            Dim sp3 As String = sp(1)
-            sp2 = sp3.Split(" ")
+            sp2 = sp(1).Split(" ")
             clientsn = sp2(0)
             clientissuedby = sp(2)
         End If
     End Sub
 
-    Private Sub Form1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub child_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub child_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Under Mono a change of ShowInTaskbar recreates the window and raises Load again; [lock] is
         ' set by the first Load only, so the rest runs once.
         If [lock] IsNot Nothing Then Exit Sub
@@ -453,7 +452,7 @@ Public Class child
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sentdir.TextChanged
+    Private Sub sentdir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sentdir.TextChanged
 
     End Sub
 
