@@ -23,7 +23,7 @@ Public Class FileWatcherC
         If shutdown Then Exit Sub
         fw = New FileSystemWatcher
         fw.IncludeSubdirectories = includeSubs
-        fw.NotifyFilter = (((NotifyFilters.FileName Or NotifyFilters.DirectoryName) Or NotifyFilters.LastWrite) Or NotifyFilters.CreationTime)
+        fw.NotifyFilter = NotifyFilters.FileName Or NotifyFilters.DirectoryName Or NotifyFilters.LastWrite Or NotifyFilters.CreationTime
         fw.Path = watchDir
         fw.EnableRaisingEvents = True
         While Not shutdown

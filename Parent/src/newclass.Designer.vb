@@ -57,7 +57,6 @@ Partial Class newclass
         Me.GroupBox1.SuspendLayout()
         Me.TabPage3.SuspendLayout()
         Me.SuspendLayout()
-        Dim clientRect As System.Drawing.Rectangle = Me.ClientRectangle
         '
         'panelX
         '
